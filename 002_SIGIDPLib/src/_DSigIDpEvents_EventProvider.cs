@@ -37,5 +37,21 @@ namespace SIGIDPLib {
             Finalize();
             GC.SuppressFinalize(this);
         }
+
+        /// <summary>
+        /// Unadvises every sink helper from the connection point and releases the connection
+        /// point; nothing is held when Init never ran.
+        /// </summary>
+        public void Finalize() {
+            if (m_ConnectionPoint == null) {
+                return;
+            }
+            foreach (_DSigIDpEvents_SinkHelper aSinkHelper in m_aEventSinkHelpers) {
+                m_ConnectionPoint.Unadvise(aSinkHelper.m_dwCookie);
+            }
+            m_aEventSinkHelpers.Clear();
+            Marshal.ReleaseComObject(m_ConnectionPoint);
+            m_ConnectionPoint = null;
+        }
     }
 }

@@ -7,7 +7,7 @@ namespace AxSIGIDPLib
 
 	[System.Windows.Forms.AxHost.ClsidAttribute("{f79e8ea0-a08e-44b0-bb42-58fdb7e4b49d}")]
 	[System.ComponentModel.DesignTimeVisibleAttribute(true)]
-	public class AxSigIDp : System.Windows.Forms.AxHost
+	public class AxSigIDp : SigIDpStubs.AxHostStandIn
 	{
 		private SIGIDPLib._DSigIDp ocx = null;
 		private AxSigIDpEventMulticaster eventMulticaster;
