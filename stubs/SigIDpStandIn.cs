@@ -23,15 +23,20 @@ namespace SigIDpStubs
 		private string lowResInclusionFilepath = "";
 		private byte[] lowResBuffer = new byte[0];
 
+		private bool PadOpen
+		{
+			get { return !string.IsNullOrEmpty(sensorImage); }
+		}
+
 		public short InitDevice()
 		{
 			sensorImage = Environment.GetEnvironmentVariable("SIGIDP_SENSOR_IMAGE");
-			return string.IsNullOrEmpty(sensorImage) ? NoDevice : Done;
+			return PadOpen ? Done : NoDevice;
 		}
 
 		public short CloseDevice()
 		{
-			if (string.IsNullOrEmpty(sensorImage))
+			if (!PadOpen)
 			{
 				return NoDevice;
 			}
@@ -112,7 +117,7 @@ namespace SigIDpStubs
 
 		private short Create(string filepath, ImageFormat format, string extension)
 		{
-			if (string.IsNullOrEmpty(sensorImage))
+			if (!PadOpen)
 			{
 				return NoDevice;
 			}
@@ -139,7 +144,7 @@ namespace SigIDpStubs
 		/// </summary>
 		private Bitmap Capture()
 		{
-			if (string.IsNullOrEmpty(sensorImage))
+			if (!PadOpen)
 			{
 				return null;
 			}
