@@ -209,6 +209,7 @@ Partial Public Class Form1
     Private Sub cmdBmpBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBmpBuffer.Click
         ' Declare and instantiate SaveFileDialog Object
         Dim dlgSave As New SaveFileDialog()
+        Dim aBytes As Array, fs As System.IO.FileStream = Nothing, fl As System.IO.FileStream = Nothing
         ' Set Title 
         dlgSave.Title = "Save Fingerprint BMP"
         dlgSave.Filter = "BMP Files (*.bmp)|*.bmp"
@@ -227,11 +228,9 @@ Partial Public Class Form1
                 AxSigIDp1.SetLowResInclusion(False)
             End If
 
-            Dim aBytes As Array, fs As System.IO.FileStream
-
             aBytes = CType(AxSigIDp1.BmpBufferBytes(), Array)
 
-            ' From here on, any file open or write error also ends at the "canceled" message.
+            ' From here on, any file open or write error ends at ErrHandler, which closes the files.
             On Error GoTo ErrHandler
             If aBytes.Length <> 0 Then
                 fs = New System.IO.FileStream(dlgSave.FileName, System.IO.FileMode.Create, _
@@ -239,7 +238,7 @@ Partial Public Class Form1
                 fs.Write(aBytes, 0, aBytes.Length)
                 fs.Close()
 
-                Dim aLowBytes As Array, fl As System.IO.FileStream
+                Dim aLowBytes As Array
                 If chkLowRes.Checked Then
                     aLowBytes = CType(AxSigIDp1.BmpBufferBytesLowRes(), Array)
                     Dim NameStr As String
@@ -259,6 +258,13 @@ Partial Public Class Form1
         Exit Sub
 
 ErrHandler:
+        If Not fs Is Nothing Then fs.Close()
+        If Not fl Is Nothing Then fl.Close()
+        If Err.Number <> 0 Then
+            MsgBox("Failed to save file." & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, _
+                   "")
+            Exit Sub
+        End If
         MsgBox("User has canceled operation.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, _
                "")
         Exit Sub
