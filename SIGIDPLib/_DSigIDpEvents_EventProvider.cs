@@ -10,12 +10,10 @@ namespace SIGIDPLib {
 
         private void Init()
         {
-            UCOMIConnectionPoint aConnectionPoint = null;
             // Interface ID of the event source interface; it must match what the control exposes,
             // or FindConnectionPoint returns no connection point.
             Guid aGuid = new Guid(0x72D74CC9, 0x13AB, 0x4D94, 0x96, 0x17, 0xD2, 0xA0, 0x8D, 0x70, 0x2C, 0x7E);
-            m_ConnectionPointContainer.FindConnectionPoint(ref aGuid, out aConnectionPoint);
-            m_ConnectionPoint = (UCOMIConnectionPoint) aConnectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref aGuid, out m_ConnectionPoint);
             // The sink list starts empty here, so it exists only once Init has run.
             m_aEventSinkHelpers = new ArrayList();
         }
